@@ -140,8 +140,15 @@ Public Shared Function KernelIoControl(ByVal dwIoControlCode As Integer, _
     Private Sub Importa_Click_1(ByVal sender As Object, ByVal e As EventArgs) Handles Importa.Click
         pathName = stripExtraSlash(TreeView1.SelectedNode.FullPath)
         fileName = TreeView1.SelectedNode.Text
-        ' True overwrites a file of the same name already in \Windows.
-        System.IO.File.Copy(pathName, "\Windows\" & fileName, True)
+        ' True overwrites a file of the same name already in \Windows. A folder can't be copied, and
+        ' a font of \Windows copied onto itself would be emptied: either shows the error instead.
+        Try
+            If StrComp(pathName, "\Windows\" & fileName, CompareMethod.Text) = 0 Then Throw New IOException(pathName & " is already in \Windows")
+            System.IO.File.Copy(pathName, "\Windows\" & fileName, True)
+        Catch ex As Exception
+            MsgBox(ex.ToString)
+            Exit Sub
+        End Try
         Dim fileNode As TreeNode
         fileNode = New TreeNode
         fileNode.Text = fileName

@@ -116,6 +116,17 @@ Public Class FileFinderTests
     End Sub
 
     <Fact>
+    Public Sub Import_OfAFolderOrAFontOfWindowsShowsTheErrorAndKeepsTheFont()
+        form.Menu.MenuItems(0).PerformClick()
+        System.IO.File.WriteAllText("/Windows/" & name & ".ttf", "old")
+        form.TreeView1.SelectedNode = Child(Open("/Windows"), name & ".ttf")
+        form.Menu.MenuItems(0).PerformClick()
+        Assert.Equal(2, answered)
+        Assert.Equal("old", System.IO.File.ReadAllText("/Windows/" & name & ".ttf"))
+        Assert.False(form.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub Exit_ClosesTheWindow()
         form.Menu.MenuItems(1).PerformClick()
         Assert.True(form.IsDisposed)
