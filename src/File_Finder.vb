@@ -154,7 +154,11 @@ Public Shared Function KernelIoControl(ByVal dwIoControlCode As Integer, _
         fileNode.Text = fileName
         fileNode.ImageIndex = icoFile
         fileNode.SelectedImageIndex = icoFile
-        TreeView1.SelectedNode.Nodes.Add(fileNode)
+        ' The copy stands in \Windows, so its node goes under that folder.
+        Dim windowsNode As TreeNode
+        For Each windowsNode In TreeView1.Nodes(0).Nodes
+            If windowsNode.Text = "Windows" Then windowsNode.Nodes.Add(fileNode)
+        Next windowsNode
         ' Answering No closes the window without the restart.
         If MsgBox("Importation Happened with success. To visualize the new FONT to restart the System", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             Me.Close()
