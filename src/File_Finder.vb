@@ -137,7 +137,7 @@ Public Shared Function KernelIoControl(ByVal dwIoControlCode As Integer, _
         Me.Close()
     End Sub
 
-    Private Sub Importa_Click_1(ByVal sender As Object, ByVal e As EventArgs) Handles Importa.Click
+    Private Sub Importa_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Importa.Click
         pathName = stripExtraSlash(TreeView1.SelectedNode.FullPath)
         fileName = TreeView1.SelectedNode.Text
         ' True overwrites a file of the same name already in \Windows. A folder can't be copied, and
@@ -170,7 +170,7 @@ Public Shared Function KernelIoControl(ByVal dwIoControlCode As Integer, _
         Dim nInBufSize As Integer = 0
         Dim lpOutBuf As IntPtr = IntPtr.Zero
         Dim nOutBufSize As Integer = 0
-        Dim lpBytesReturned As Integer = IntPtr.Zero
+        Dim lpBytesReturned As Integer = 0
         KernelIoControl(dwIoControlCode, lpInBuf, nInBufSize, lpOutBuf, nOutBufSize, lpBytesReturned)
 
 
