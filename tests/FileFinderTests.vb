@@ -1,6 +1,7 @@
 ''' <summary>
-''' One test a job of File_Finder, on folders and files that each test makes under /tmp, walked
-''' from the tree's root "\" as a user expands it (MONO_IOMAP=all maps "\" to "/").
+''' Tests of File_Finder's start, tree, selection and menus, on folders and files that each test
+''' makes under /tmp, walked from the tree's root "\" as a user expands it (MONO_IOMAP=all maps
+''' "\" to "/").
 ''' </summary>
 Public Class FileFinderTests
     Implements IDisposable
